@@ -124,3 +124,11 @@ Friend Class iFormColorCollectionEditor
 
     End Function
 End Class
+
+''' <summary>
+''' A list of colours, shown in a PropertyGrid as "3 colors" and edited with the collection editor.
+''' </summary>
+<TypeConverter(GetType(iFormColorCollectionConverter)), Editor(GetType(iFormColorCollectionEditor), GetType(UITypeEditor))> _
+Public Class iFormColorCollection
+    Inherits System.Collections.ObjectModel.Collection(Of Color)
+End Class
