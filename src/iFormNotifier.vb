@@ -57,7 +57,7 @@ Public Class iFormNotifier
     ''' <summary>
     ''' True means the animation timer moves the form in, and False means it moves the form out.
     ''' </summary>
-    Private bAppearing As Boolean
+    Private bAppearing As Boolean = True
     Public bShouldRemainVisible As Boolean
     Private bMouseIsOn As Boolean
     ''' <summary>
@@ -70,6 +70,29 @@ Public Class iFormNotifier
 #End Region
 
 #End Region
+
+    Public Sub New()
+        MyBase.New()
+        fNotifier = New iFormNotifierForm(Me)
+        tmWait = New Timer
+        tmAnimation = New Timer
+        bCloseButtonVisible = True
+        clSlint1 = Color.Blue
+        clSlint2 = Color.Blue
+        clGColor1 = Color.White
+        clTitle = Color.Gray
+        clMSG = Color.Gray
+        clBorder = SystemColors.WindowFrame
+        clCloseBorder = SystemColors.WindowFrame
+        clCloseHover = SystemColors.Highlight
+        clLinkHover = SystemColors.HotTrack
+        ftTitle = New Font(SystemFonts.DefaultFont, FontStyle.Bold)
+        ftMSGFont = SystemFonts.DefaultFont
+        iSlintHeight = 9
+        iSpeed = 1
+        iDelay = 3000
+        szSize = New Size(400, 100)
+    End Sub
 
 #Region " Properties "
 

@@ -7,6 +7,7 @@ Partial Public Class iFormNotifierForm
     ''' </summary>
     Public Sub New(ByVal Parent As iFormNotifier)
         MyBase.New()
+        InitializeComponent()
 
         pParent = Parent
         ' Double buffering avoids flicker from the full repaint done on each mouse move.
