@@ -11,6 +11,7 @@ Public MustInherit Class PropertyEditorBase
     Inherits UITypeEditor
 
     Private edSvc As IWindowsFormsEditorService
+    Private ctlEdit As Control
 
     Protected MustOverride Function GetEditControl(ByVal PropertyName As String, ByVal CurrentValue As Object) As Control
 
@@ -27,12 +28,16 @@ Public MustInherit Class PropertyEditorBase
         edSvc = CType(provider.GetService(GetType(IWindowsFormsEditorService)), IWindowsFormsEditorService)
         If edSvc Is Nothing Then Return value
 
-        Dim EditControl As Control = GetEditControl(context.PropertyDescriptor.Name, value)
-        edSvc.DropDownControl(EditControl)
-        Return GetEditedValue(EditControl, context.PropertyDescriptor.Name, value)
+        ctlEdit = GetEditControl(context.PropertyDescriptor.Name, value)
+        edSvc.DropDownControl(ctlEdit)
+        Return GetEditedValue(ctlEdit, context.PropertyDescriptor.Name, value)
     End Function
 
+    ''' <summary>
+    ''' Only closes a drop-down that shows: putting the control into the still hidden drop-down
+    ''' already raises its VisibleChanged once.
+    ''' </summary>
     Protected Sub CloseDropDownWindow()
-        If edSvc IsNot Nothing Then edSvc.CloseDropDown()
+        If ctlEdit.Parent IsNot Nothing AndAlso ctlEdit.Parent.Visible Then edSvc.CloseDropDown()
     End Sub
 End Class
