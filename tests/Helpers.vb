@@ -47,6 +47,7 @@ Class GridHost
     Public ReadOnly Descriptor As PropertyDescriptor
     Public User As Action(Of Control)
     Public Closed As Boolean
+    Private dropDown As Form
 
     Sub New(ByVal component As Object, ByVal propertyName As String, ByVal user As Action(Of Control))
         Me.Component = component
@@ -63,14 +64,15 @@ Class GridHost
     End Function
 
     Sub DropDownControl(ByVal control As Control) Implements IWindowsFormsEditorService.DropDownControl
-        Dim host As New Form With {.ShowInTaskbar = False}
-        host.Controls.Add(control)
-        host.Show()
+        dropDown = New Form With {.ShowInTaskbar = False}
+        dropDown.Controls.Add(control)
+        dropDown.Show()
         User(control)
-        host.Dispose()
+        dropDown.Dispose()
     End Sub
 
     Sub CloseDropDown() Implements IWindowsFormsEditorService.CloseDropDown
+        Assert.True(dropDown.Visible, "closed before the drop-down showed")
         Closed = True
     End Sub
 
