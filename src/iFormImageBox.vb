@@ -248,7 +248,7 @@ Public Property [ToolBar]() As Boolean
             ' Transparent is stored as White, with the alpha field set to 0.
             If value = Color.Transparent Then
                 value = Color.White
-                clAlpha = 0
+                Me.ToolBarAlpha = 0
             End If
             clToolbarColor = value
             tTools.tbBackColor = value

@@ -70,7 +70,7 @@ Public Class ToolbarTests
     End Sub
 
     <Fact>
-    Public Sub ToolBarColorAndAlpha_PaintBarHalfTransparentOverImage()
+    Public Sub ToolBarColorAndAlpha_PaintBarHalfTransparentOverImage_TransparentColourShowsImage()
         Using f As New Form
             Dim box As New iFormImageBox With {.Size = New Size(200, 150), .Image = TestImage(), .SizeMode = PictureBoxSizeMode.StretchImage}
             f.Controls.Add(box)
@@ -84,6 +84,12 @@ Public Class ToolbarTests
                 ' Red at 120 of 255 over the blue image: both show.
                 Assert.InRange(CInt(pixel.R), 100, 140)
                 Assert.InRange(CInt(pixel.B), 115, 155)
+
+                ' Transparent leaves the image as it is under the bar.
+                box.ToolBarColor = Color.Transparent
+                Assert.Equal(0, box.ToolBarAlpha)
+                Tools(box).DrawToBitmap(bmp, New Rectangle(0, 0, 200, 25))
+                Assert.Equal(Color.Blue.ToArgb(), bmp.GetPixel(100, 20).ToArgb())
             End Using
         End Using
     End Sub
