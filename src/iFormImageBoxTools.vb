@@ -3,7 +3,6 @@
 ''' command of the box's context menu. A button clicks its menu item, so the box's own code runs
 ''' the command.
 ''' </summary>
-<System.ComponentModel.ToolboxItem(False)> _
 Public Class iFormImageBoxTools
     Inherits ToolStrip
 
