@@ -106,10 +106,11 @@ Partial Public Class iFormImageBox
     End Function
     Public Function PasteFromClipboard() As Boolean
         Try
-            ' Clipboard.GetImage returns Nothing when the clipboard holds no image. The box is
-            ' then cleared and the call still returns True.
-            Me.Image = Clipboard.GetImage
-            PasteFromClipboard = True
+            ' Clipboard.GetImage returns Nothing when the clipboard holds no image. The box then
+            ' keeps its image and the call returns False.
+            Dim imgPasted As Image = Clipboard.GetImage
+            PasteFromClipboard = imgPasted IsNot Nothing
+            If imgPasted IsNot Nothing Then Me.Image = imgPasted
         Catch ex As Exception
             PasteFromClipboard = False
         End Try
@@ -171,13 +172,12 @@ Public Property [ToolBar]() As Boolean
         End Get
         Set(ByVal value As Boolean)
             bVisible = value
-            ' Both branches turn the context menu off. OnMouseMove and OnMouseLeave skip hiding
+            ' Only True turns the context menu off. OnMouseMove and OnMouseLeave skip hiding
             ' while this is True.
             If value Then
                 Me.ImageContextMenu = False
                 tTools.Visible = True
             Else
-                Me.ImageContextMenu = False
                 tTools.Visible = True
                 tTools.Hide()
             End If
@@ -323,18 +323,20 @@ Public Property [ToolBar]() As Boolean
         If opdia.ShowDialog = DialogResult.Cancel Then Exit Sub
         Dim fName As String = opdia.FileName
         Dim ext As String = Me.GetExtension(fName)
-        ' Only these four extensions save anything. Any other extension, such as ".jpg", writes no
-        ' file and raises no event.
-        Select Case ext
+        Dim bSaved As Boolean = False
+        ' Only these four extensions save anything, in any case. Any other extension, such as
+        ' ".jpg", writes no file and raises no event; it and a failed save show a message.
+        Select Case ext.ToLower()
             Case ".bmp"
-                Me.SaveImageAs(fName, Imaging.ImageFormat.Bmp)
+                bSaved = Me.SaveImageAs(fName, Imaging.ImageFormat.Bmp)
             Case ".png"
-                Me.SaveImageAs(fName, Imaging.ImageFormat.Png)
+                bSaved = Me.SaveImageAs(fName, Imaging.ImageFormat.Png)
             Case ".jpeg"
-                Me.SaveImageAs(fName, Imaging.ImageFormat.Jpeg)
+                bSaved = Me.SaveImageAs(fName, Imaging.ImageFormat.Jpeg)
             Case ".gif"
-                Me.SaveImageAs(fName, Imaging.ImageFormat.Gif)
+                bSaved = Me.SaveImageAs(fName, Imaging.ImageFormat.Gif)
         End Select
+        If Not bSaved Then MsgBox("The image could not be saved!", , "iFormImageBox")
     End Sub
     Private Sub Load_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmsLoad.Click
         Dim opDia As New OpenFileDialog
@@ -344,10 +346,11 @@ Public Property [ToolBar]() As Boolean
         End With
         If opDia.ShowDialog = DialogResult.Cancel Then Exit Sub
         Dim fName As String = opDia.FileName
-        Me.LoadImage(fName)
+        If Not Me.LoadImage(fName) Then MsgBox("The image could not be loaded!", , "iFormImageBox")
     End Sub
     Private Sub cmsrot90_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmsRot90.Click
-        ' Requires an image; with Image Nothing this line throws.
+        ' With no image there is nothing to turn.
+        If Me.Image Is Nothing Then Exit Sub
         Me.Image.RotateFlip(RotateFlipType.Rotate90FlipNone)
         If Me.AutoOrientation = True Then
             ' A 90 degree turn swaps the dimensions, so 640x480 becomes 480x640. The box is
@@ -360,26 +363,30 @@ Public Property [ToolBar]() As Boolean
         Me.Invalidate()
     End Sub
     Private Sub cmsrot180_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmsRot180.Click
+        If Me.Image Is Nothing Then Exit Sub
         Me.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
-        If Me.SizeMode = PictureBoxSizeMode.Normal Or Me.SizeMode = PictureBoxSizeMode.CenterImage Then
+        If Me.AutoOrientation = True And (Me.SizeMode = PictureBoxSizeMode.Normal Or Me.SizeMode = PictureBoxSizeMode.CenterImage) Then
             Me.Width = Me.Image.Width
             Me.Height = Me.Image.Height
         End If
         Me.Invalidate()
     End Sub
     Private Sub cmsrot270_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmsRot270.Click
+        If Me.Image Is Nothing Then Exit Sub
         Me.Image.RotateFlip(RotateFlipType.Rotate270FlipNone)
-        If Me.SizeMode = PictureBoxSizeMode.Normal Or Me.SizeMode = PictureBoxSizeMode.CenterImage Then
+        If Me.AutoOrientation = True And (Me.SizeMode = PictureBoxSizeMode.Normal Or Me.SizeMode = PictureBoxSizeMode.CenterImage) Then
             Me.Width = Me.Image.Width
             Me.Height = Me.Image.Height
         End If
         Me.Invalidate()
     End Sub
     Private Sub FlipX_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmsFlipx.Click
+        If Me.Image Is Nothing Then Exit Sub
         Me.Image.RotateFlip(RotateFlipType.RotateNoneFlipX)
         Me.Invalidate()
     End Sub
     Private Sub FlipY_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmsFlipy.Click
+        If Me.Image Is Nothing Then Exit Sub
         ' Rotating 180 and flipping X is the same as a vertical flip.
         Me.Image.RotateFlip(RotateFlipType.Rotate180FlipX)
         Me.Invalidate()

@@ -47,10 +47,15 @@ Public Class ImageBoxTests
     <Fact>
     Public Sub MenuCopy_PutsImageOnClipboard_MenuPaste_RaisesImagePasted()
         Dim box = BoxWithImage()
+        Dim image = box.Image
         Dim copied, pasted As Boolean
         AddHandler box.ImageCopied, Sub() copied = True
         AddHandler box.ImagePasted, Sub() pasted = True
         Clipboard.Clear()
+
+        ' An empty clipboard pastes nothing and leaves the image.
+        Assert.False(box.PasteFromClipboard())
+        Assert.Same(image, box.Image)
 
         box.cmsCopy.PerformClick()
         Assert.True(copied)
@@ -63,6 +68,13 @@ Public Class ImageBoxTests
 
     <Fact>
     Public Sub MenuRotate90_TurnsImage_AndSizesBoxOnlyWhenAutoOrientationAndNormalOrCenter()
+        ' With no image, the turn and flip commands do nothing.
+        Dim empty As New iFormImageBox
+        For Each item In {empty.cmsRot90, empty.cmsRot180, empty.cmsRot270, empty.cmsFlipx, empty.cmsFlipy}
+            item.PerformClick()
+        Next
+        Assert.Null(empty.Image)
+
         Dim box = BoxWithImage()
         box.cmsRot90.PerformClick()
         Assert.Equal(New Size(48, 64), box.Image.Size)

@@ -36,6 +36,8 @@ Public Class ToolbarTests
 
             box.ImageContextMenu = True
             Assert.Same(box.cms1, box.ContextMenuStrip)
+            box.KeepToolBarVisible = False
+            Assert.Same(box.cms1, box.ContextMenuStrip)
             box.ToolBar = True
             Assert.False(box.ImageContextMenu)
             Assert.Null(box.ContextMenuStrip)
