@@ -507,9 +507,12 @@ Public Class iFormNotifier
 
     ''' <summary>
     ''' The form is hidden before Close is raised, so a handler that calls Show again is not undone
-    ''' by this hide.
+    ''' by this hide. The timers stop and the next Show appears again.
     ''' </summary>
     Private Sub fNotifier_CloseClick() Handles fNotifier.CloseClick
+        tmWait.Stop()
+        tmAnimation.Stop()
+        bAppearing = True
         fNotifier.Hide()
         RaiseEvent Close()
     End Sub
@@ -519,12 +522,12 @@ Public Class iFormNotifier
     End Sub
 
     ''' <summary>
-    ''' Opacity grows with how far the top edge sits above the working-area height, divided by
+    ''' Opacity grows with how far the top edge sits above the working-area bottom, divided by
     ''' Size.Height plus 10. With Size.Height 100 and the form stopped at 106 pixels above, it
     ''' returns 106 * 100 / 110 / 100, about 0.96, so a slide-in never reaches full opacity.
     ''' </summary>
     Private Function GetOpacityFromPosition() As Single
-        Dim i As Integer = Screen.PrimaryScreen.WorkingArea.Height - fNotifier.Top
+        Dim i As Integer = Screen.PrimaryScreen.WorkingArea.Bottom - fNotifier.Top
         ' The integer difference is scaled by 100 and divided by 100 again. The result is the
         ' plain ratio i / (Size.Height + 10) as a Single.
         Dim d As Single = (i * 100 / (szSize.Height + 10)) / 100
@@ -541,11 +544,12 @@ Public Class iFormNotifier
     End Sub
 
     ''' <summary>
-    ''' Leaving restarts the full Delay countdown from zero.
+    ''' Leaving restarts the full Delay countdown from zero, unless the form is hidden or still
+    ''' moving: the end of appearing starts it then, and a hide goes on.
     ''' </summary>
     Private Sub fNotifier_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles fNotifier.MouseLeave
         bMouseIsOn = False
-        tmWait.Start()
+        If fNotifier.Visible And Not tmAnimation.Enabled Then tmWait.Start()
     End Sub
 
     ''' <summary>
@@ -598,8 +602,7 @@ Public Class iFormNotifier
                     If fNotifier.Top > Screen.PrimaryScreen.WorkingArea.Bottom Then
                         tmAnimation.Stop()
                         fNotifier.Hide()
-                        ' Only a completed hide resets bAppearing. A close-button hide leaves it
-                        ' as it was.
+                        ' A completed hide resets bAppearing, as a close-button hide does.
                         bAppearing = True
                     End If
                 End If

@@ -152,10 +152,11 @@ Partial Public Class iFormNotifierForm
     End Sub
 
     ''' <summary>
-    ''' This can raise both events if the point lies in both areas.
+    ''' This can raise both events if the point lies in both areas. Close needs the close button
+    ''' to show.
     ''' </summary>
     Private Sub iFormNotifierForm_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
-        If rcClose.Contains(e.X, e.Y) Then
+        If Parent.CloseButton AndAlso rcClose.Contains(e.X, e.Y) Then
             RaiseEvent CloseClick()
         End If
         If rcText.Contains(e.X, e.Y) Then
@@ -193,17 +194,16 @@ Partial Public Class iFormNotifierForm
             ClientBrush = New SolidBrush(Parent.ClientGradientColor1)
         End If
 
-
-        ' Both slint brushes are created for every style. A SlintHeight of 0 or 1 gives a
-        ' rectangle with zero height here or in rcSlintReflect, and LinearGradientBrush throws on
-        ' that, so SlintHeight must be at least 2.
-        Dim SlintBrush As Brush = New Drawing2D.LinearGradientBrush( _
-            rcSlint, Parent.SlintColor1, Parent.SlintColor2, System.Drawing.Drawing2D.LinearGradientMode.Vertical)
-        Dim GlassyBrush As Brush = New Drawing2D.LinearGradientBrush( _
-            rcSlintReflect, Color.FromArgb(120, 255, 255, 255), Color.FromArgb(90, 255, 255, 255), System.Drawing.Drawing2D.LinearGradientMode.Vertical)
-
         With e.Graphics
             If Parent.Style = iFormNotifier.nStyle.None Then
+                ' Only this style draws the slint, so only it creates the slint brushes. A
+                ' SlintHeight of 0 or 1 gives a rectangle with zero height here or in
+                ' rcSlintReflect, and LinearGradientBrush throws on that, so here SlintHeight must
+                ' be at least 2.
+                Dim SlintBrush As Brush = New Drawing2D.LinearGradientBrush( _
+                    rcSlint, Parent.SlintColor1, Parent.SlintColor2, System.Drawing.Drawing2D.LinearGradientMode.Vertical)
+                Dim GlassyBrush As Brush = New Drawing2D.LinearGradientBrush( _
+                    rcSlintReflect, Color.FromArgb(120, 255, 255, 255), Color.FromArgb(90, 255, 255, 255), System.Drawing.Drawing2D.LinearGradientMode.Vertical)
 
                 'draw client
                 .FillRectangle(ClientBrush, rect)
@@ -213,6 +213,8 @@ Partial Public Class iFormNotifierForm
                 If Parent.SlintGlassEffect Then
                     .FillRectangle(GlassyBrush, rcSlintReflect)
                 End If
+                SlintBrush.Dispose()
+                GlassyBrush.Dispose()
 
                 'draw border
                 .DrawRectangle(New Pen(Parent.BorderColor), rcForm)
@@ -288,6 +290,7 @@ Partial Public Class iFormNotifierForm
                     .InterpolationColors = pOutlookStyle
                 End With
                 .FillRectangle(ClientBackground, rcStyleColorAreaSolid)
+                ClientBackground.Dispose()
                 ' This is a white sheen over the upper half, inset 1 pixel at each side.
                 .FillRectangle( _
                     New Drawing2D.LinearGradientBrush( _
@@ -317,6 +320,7 @@ Partial Public Class iFormNotifierForm
                 End With
                 .FillRectangle(ClientHighLight, New Rectangle(rcClientP5.X, rcClientP5.Y, 3, rcClientP5.Height))
                 .FillRectangle(ClientHighLight, New Rectangle(rcClientP5.X + rcClientP5.Width - 3, rcClientP5.Y, 3, rcClientP5.Height))
+                ClientHighLight.Dispose()
                 .DrawLine(New Pen(Color.FromArgb(150, 0, 0, 0), 2), rcClientP5.X, rcClientP5.Y, rcClientP5.X + rcClientP5.Width, rcClientP5.Y)
 
                 'draw close
@@ -388,6 +392,7 @@ Partial Public Class iFormNotifierForm
             End If
 
         End With
+        ClientBrush.Dispose()
 
     End Sub
 End Class

@@ -65,6 +65,34 @@ Public Class NotifierTests
         Click(f, 387, 29)
         Assert.True(closed)
         Assert.False(f.Visible)
+
+        ' With no close button shown, a click there closes nothing.
+        closed = False
+        n.CloseButton = False
+        n.Show()
+        Click(f, 387, 29)
+        Assert.False(closed)
+        Assert.True(f.Visible)
+        f.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub ClosedAfterSlidingIn_ShowSlidesInAgain()
+        Dim n = NewNotifier()
+        n.Animate = True
+        n.AnimationType = iFormNotifier.NotifierAnimationType.Slide
+        n.Delay = 5000
+        n.Show()
+        Dim f = PopUp(n)
+        Dim area = Screen.PrimaryScreen.WorkingArea
+        Assert.True(WaitFor(Function() f.Bottom + 5 < area.Bottom))
+        Click(f, 387, 29)
+        Assert.False(f.Visible)
+
+        n.Show()
+        Assert.True(WaitFor(Function() f.Bottom + 5 < area.Bottom))
+        Assert.True(f.Visible)
+        f.Hide()
     End Sub
 
     <Fact>
@@ -76,6 +104,21 @@ Public Class NotifierTests
         Assert.False(WaitFor(Function() Not f.Visible, 800))
         Raise(f, "OnMouseLeave", EventArgs.Empty)
         Assert.True(WaitFor(Function() Not f.Visible, 3000))
+    End Sub
+
+    <Fact>
+    Public Sub FixedSingle_PaintsWithoutSlint()
+        Dim n = NewNotifier()
+        n.Style = iFormNotifier.nStyle.FixedSingle
+        n.SlintHeight = 0
+        n.Delay = 5000
+        n.Show()
+        Dim f = PopUp(n)
+        Using bmp As New Bitmap(f.Width, f.Height)
+            f.DrawToBitmap(bmp, New Rectangle(Point.Empty, f.Size))
+            Assert.Equal(Color.White.ToArgb(), bmp.GetPixel(200, 5).ToArgb())
+        End Using
+        f.Hide()
     End Sub
 
     <Fact>
