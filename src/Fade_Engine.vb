@@ -97,6 +97,7 @@ Public Class iFormFadeEngine
             If Not (components Is Nothing) Then
                 components.Dispose()
             End If
+            tmAnimate.Dispose()
         End If
         MyBase.Dispose(disposing)
     End Sub
@@ -309,12 +310,13 @@ Public Class iFormFadeEngine
                 fForm.Opacity += FadeIncrement
                 RaiseEvent FadingIn()
                 iCurrentOpacity = Math.Round(fForm.Opacity, 2)
-                ' The fade stops only when the rounded opacity equals the end value exactly, so
-                ' the gap between start and end should be a whole multiple of FadeIncrement. For
-                ' example, start 0.20, end 0.80 and step 0.05 stop after 12 ticks.
-                If iCurrentOpacity = iEndOpacity Then
+                ' The fade stops once the rounded opacity reaches the end value, and the form then
+                ' takes the end value exactly. For example, start 0.20, end 0.80 and step 0.05
+                ' stop after 12 ticks, and step 0.07 after 9 ticks.
+                If iCurrentOpacity >= iEndOpacity Then
                     'Fade complete
                     tmAnimate.Stop()
+                    fForm.Opacity = iEndOpacity
                     RaiseEvent FadeInComplete()
                 End If
 
@@ -325,9 +327,10 @@ Public Class iFormFadeEngine
                 iCurrentOpacity = Math.Round(fForm.Opacity, 2)
                 ' Fading out runs from the form's current opacity down to StartOpacity. Unlike
                 ' FadeIn, Fadeout never resets the opacity first.
-                If iCurrentOpacity = iStartOpacity Then
+                If iCurrentOpacity <= iStartOpacity Then
                     'Fade complete
                     tmAnimate.Stop()
+                    fForm.Opacity = iStartOpacity
                     If bCloseForm = True Then
                         fForm.Close()
                     End If
@@ -339,9 +342,10 @@ Public Class iFormFadeEngine
                 fnewForm.Opacity += FadeIncrement
                 RaiseEvent FadingIn()
                 iCurrentOpacity = Math.Round(fnewForm.Opacity, 2)
-                If iCurrentOpacity = iEndOpacity Then
+                If iCurrentOpacity >= iEndOpacity Then
                     'Fade complete
                     tmAnimate.Stop()
+                    fnewForm.Opacity = iEndOpacity
                     RaiseEvent NewFormFadeInComplete()
                 End If
 
@@ -350,9 +354,10 @@ Public Class iFormFadeEngine
                 fnewForm.Opacity -= FadeIncrement
                 RaiseEvent FadingOut()
                 iCurrentOpacity = Math.Round(fnewForm.Opacity, 2)
-                If iCurrentOpacity = iStartOpacity Then
+                If iCurrentOpacity <= iStartOpacity Then
                     'Fade complete
                     tmAnimate.Stop()
+                    fnewForm.Opacity = iStartOpacity
                     ' A form faded out this way is hidden, not closed, so it can be faded in
                     ' again.
                     fnewForm.Hide()
@@ -368,7 +373,7 @@ Public Class iFormFadeEngine
                 iCurrentOpacity1 = Math.Round(fFadeInForm.Opacity, 2)
                 ' The crossfade ends when either form reaches its target. The incoming form is not
                 ' hidden or adjusted, so it keeps whatever opacity it has at that tick.
-                If iCurrentOpacity = iStartOpacity Or iCurrentOpacity1 = iEndOpacity Then
+                If iCurrentOpacity <= iStartOpacity Or iCurrentOpacity1 >= iEndOpacity Then
                     tmAnimate.Stop()
                     'Stop the timer.
                     fFadeOutForm.Hide()

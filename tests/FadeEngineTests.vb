@@ -37,6 +37,15 @@ Public Class FadeEngineTests
         Assert.True(WaitFor(Function() fadedIn))
         Assert.Equal(0.8, f.Opacity, 2)
         Assert.Equal(12, ticks)
+
+        ' A step that does not divide the gap stops at the end value too.
+        ticks = 0
+        fadedIn = False
+        engine.FadeIncrement = 0.07
+        engine.FadeIn()
+        Assert.True(WaitFor(Function() fadedIn))
+        Assert.Equal(0.8, f.Opacity, 2)
+        Assert.Equal(9, ticks)
         f.Close()
     End Sub
 
