@@ -5,7 +5,7 @@ Imports system.windows.forms
 Public Class sheenPropertyEditor
     Inherits iFormControls.PropertyEditorBase
 
-    Shadows WithEvents myControl As AlphaBar
+    Private WithEvents myControl As AlphaBar
 
     Protected Overrides Function GetEditControl(ByVal PropertyName As String, ByVal CurrentValue As Object) As Control
         myControl = New AlphaBar()
@@ -39,7 +39,7 @@ End Class
 Public Class fadedSegmentPropertyEditor
     Inherits iFormControls.PropertyEditorBase
 
-    Shadows WithEvents myControl As AlphaBar
+    Private WithEvents myControl As AlphaBar
 
     Protected Overrides Function GetEditControl(ByVal PropertyName As String, ByVal CurrentValue As Object) As Control
         myControl = New AlphaBar()
@@ -189,11 +189,7 @@ Public Class iFormFadeEngine
             ' The percent stays here for the designer, while the fade uses a fraction. For
             ' example, 45 becomes 0.45.
             iStartOpacityReturn = Value
-
-            Dim d As Single
-            d = Value / 100
-            d = Math.Round(d, 2)
-            iStartOpacity = d
+            iStartOpacity = Math.Round(Value / 100, 2)
             RaiseEvent StartOpacityChanged()
         End Set
     End Property
@@ -206,11 +202,7 @@ Public Class iFormFadeEngine
             If Value < 0 Then Value = 0
             If Value > 100 Then Value = 100
             iEndopacityReturn = Value
-
-            Dim d As Single
-            d = Value / 100
-            d = Math.Round(d, 2)
-            iEndOpacity = d
+            iEndOpacity = Math.Round(Value / 100, 2)
             RaiseEvent EndOpacityChanged()
         End Set
     End Property
@@ -235,11 +227,9 @@ Public Class iFormFadeEngine
         Set(ByVal Value As Single)
             If Value < 0 Then Value = 0
             If Value > 1 Then Value = 1
-            Dim S As Single
             ' Rounded to two decimals so it matches the two-decimal opacity comparisons in the
             ' tick handler.
-            S = Math.Round(Value, 2)
-            iStep = S
+            iStep = Math.Round(Value, 2)
             RaiseEvent FadeIncrementChanged()
         End Set
     End Property
@@ -291,7 +281,6 @@ Public Class iFormFadeEngine
     Sub Crossfade(ByVal FadeOutForm As Form, ByVal FadeInForm As Form)
         fFadeOutForm = FadeOutForm
         fFadeInForm = FadeInForm
-        fFadeOutForm = FadeOutForm
         fFadeInForm.Opacity = iStartOpacity
         ' Manual start position is needed, otherwise Show would ignore Location and place the form
         ' by its own StartPosition.
@@ -387,7 +376,7 @@ End Class
 public Class integerbarPropertyEditor
     Inherits iFormControls.PropertyEditorBase
 
-    Shadows WithEvents myControl As IntegerBar
+    Private WithEvents myControl As IntegerBar
 
     Protected Overrides Function GetEditControl(ByVal PropertyName As String, ByVal CurrentValue As Object) As Control
         myControl = New IntegerBar()
