@@ -266,14 +266,13 @@ Public Class iFormNotifier
     <System.ComponentModel.Category("Image")> _
     Public Property ImageSize() As System.Drawing.Size
         Get
-            ' Nothing compares as 0 for an Integer. Any zero width therefore falls back to the
-            ' image's own size, or to 32 by 32 when there is no image, even if a height was set.
-            If szImageSize.Width = Nothing Then
+            ' A zero width falls back to the image's own size, or to 32 by 32 when there is no
+            ' image, even if a height was set.
+            If szImageSize.Width = 0 Then
                 If Image IsNot Nothing Then
                     Return Image.Size
                 Else
-                    Dim ReturnValue As New Size(32, 32)
-                    Return ReturnValue
+                    Return New Size(32, 32)
                 End If
             End If
             Return szImageSize
@@ -530,8 +529,7 @@ Public Class iFormNotifier
         Dim i As Integer = Screen.PrimaryScreen.WorkingArea.Bottom - fNotifier.Top
         ' The integer difference is scaled by 100 and divided by 100 again. The result is the
         ' plain ratio i / (Size.Height + 10) as a Single.
-        Dim d As Single = (i * 100 / (szSize.Height + 10)) / 100
-        Return d
+        Return (i * 100 / (szSize.Height + 10)) / 100
     End Function
 
     ''' <summary>

@@ -13,7 +13,6 @@ Partial Public Class iFormNotifierForm
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.Name = "iFormNotifier"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
-        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.ResumeLayout(False)
 
     End Sub

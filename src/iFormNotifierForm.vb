@@ -189,7 +189,7 @@ Partial Public Class iFormNotifierForm
         ' When the gradient is off, ClientGradientColor1 alone fills the client.
         If Parent.ClientGradient Then
             ClientBrush = New Drawing2D.LinearGradientBrush( _
-            rect, Parent.ClientGradientColor1, Parent.ClientGradientColor2, CType(Parent.ClientGradientMode, System.Drawing.Drawing2D.LinearGradientMode))
+            rect, Parent.ClientGradientColor1, Parent.ClientGradientColor2, Parent.ClientGradientMode)
         Else
             ClientBrush = New SolidBrush(Parent.ClientGradientColor1)
         End If
@@ -229,7 +229,7 @@ Partial Public Class iFormNotifierForm
                         'draw close hover glass effect
                         .FillRectangle( _
                             New SolidBrush(Color.FromArgb(100, 255, 255, 255)), _
-                            New Rectangle(rcClose.X, rcClose.Y, rcClose.Width, CSng(rcClose.Height) / 2.2))
+                            New Rectangle(rcClose.X, rcClose.Y, rcClose.Width, rcClose.Height / 2.2))
 
                         'draw close hover border
                         .DrawRectangle(New Pen(Parent.ButtonBorderColor), rcClose)
@@ -259,7 +259,7 @@ Partial Public Class iFormNotifierForm
                         'draw close hover glass effect
                         .FillRectangle( _
                             New SolidBrush(Color.FromArgb(100, 255, 255, 255)), _
-                            New Rectangle(rcClose.X, rcClose.Y, rcClose.Width, CSng(rcClose.Height) / 2.2))
+                            New Rectangle(rcClose.X, rcClose.Y, rcClose.Width, rcClose.Height / 2.2))
 
                         'draw close hover border
                         .DrawRectangle(New Pen(Parent.ButtonBorderColor), rcClose)
@@ -333,7 +333,7 @@ Partial Public Class iFormNotifierForm
                         'draw close hover glass effect
                         .FillRectangle( _
                             New SolidBrush(Color.FromArgb(100, 255, 255, 255)), _
-                            New Rectangle(rcClose.X, rcClose.Y, rcClose.Width, CSng(rcClose.Height) / 2.2))
+                            New Rectangle(rcClose.X, rcClose.Y, rcClose.Width, rcClose.Height / 2.2))
 
                         'draw close hover border
                         .DrawRectangle(New Pen(Parent.ButtonBorderColor), rcClose)
