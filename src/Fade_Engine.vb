@@ -31,7 +31,7 @@ Public Class sheenPropertyEditor
     ''' When the slider control hides itself, the drop-down must be closed, or the designer keeps
     ''' waiting for an edit result.
     ''' </summary>
-    Private Sub myForm_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles myControl.VisibleChanged
+    Private Sub myControl_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles myControl.VisibleChanged
         If Not myControl.Visible Then Me.CloseDropDownWindow()
     End Sub
 End Class
@@ -60,7 +60,7 @@ Public Class fadedSegmentPropertyEditor
         Return myControl.TrackBar1.Value
     End Function
 
-    Private Sub myForm_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles myControl.VisibleChanged
+    Private Sub myControl_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles myControl.VisibleChanged
         If Not myControl.Visible Then Me.CloseDropDownWindow()
     End Sub
 End Class
@@ -396,7 +396,7 @@ public Class integerbarPropertyEditor
         Return myControl.tb1.Value
     End Function
 
-    Private Sub myForm_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles myControl.VisibleChanged
+    Private Sub myControl_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles myControl.VisibleChanged
         If Not myControl.Visible Then Me.CloseDropDownWindow()
     End Sub
 End Class

@@ -34,7 +34,7 @@ Public Class alphabarPropertyEditor
 
         Return myControl.TrackBar1.Value
     End Function
-    Private Sub myForm_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles myControl.VisibleChanged
+    Private Sub myControl_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles myControl.VisibleChanged
         ' if the control is being hidden
         ' close the editing form
 

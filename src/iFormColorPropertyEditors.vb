@@ -45,7 +45,7 @@ Public Class coloralphaPropertyEditor
     ''' <summary>
     ''' Both buttons hide the control, so hiding is the cue to close the drop-down.
     ''' </summary>
-    Private Sub myForm_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles myControl.VisibleChanged
+    Private Sub myControl_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles myControl.VisibleChanged
         If myControl.Visible = False Then
             CloseDropDownWindow()
         End If

@@ -53,7 +53,7 @@ Partial Public Class iFormImageBox
 
 #End Region
 #Region "Functions"
-    Private ReadOnly Property myRect() As Rectangle
+    Private ReadOnly Property rcHover() As Rectangle
         Get
             ' Inner hover area. With zero padding and a 200x100 control it is (10, 0, 180, 90), so
             ' the toolbar hides within 10 px of the left, right and bottom edges.
@@ -64,7 +64,7 @@ Partial Public Class iFormImageBox
         MyBase.OnMouseMove(e)
         If Me.ToolBar = True Then
             If Me.KeepToolBarVisible = False Then
-                If myRect.Contains(e.X, e.Y) Then
+                If rcHover.Contains(e.X, e.Y) Then
                     tTools.Show()
                     bMouseOn = True
                 Else
@@ -153,7 +153,7 @@ Public Property [ToolBar]() As Boolean
             If [value] Then
                 Me.ImageContextMenu = False
                 ' The toolbar ends hidden here and is shown by OnMouseMove when the pointer enters
-                ' myRect.
+                ' rcHover.
                 tTools.Visible = True
                 tTools.Hide()
             ElseIf [value] = False Then
